@@ -1,0 +1,52 @@
+Imports System.Windows.Forms
+Imports System.Management
+
+
+Public Class frmInfo
+
+
+    Private Sub frmInfo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        LoadSysInfo()
+    End Sub
+
+
+    Private Sub LoadSysInfo()
+        lblOsVersion.Text = Environment.OSVersion.ToString()
+        lblUser.Text = Environment.UserName.ToString()
+        lblRuntime.Text = Environment.Version.ToString
+        ' "/" divides as floating point and Mid keeps five characters: 5000000 ms gives 1.388
+        ' hours.
+        lblUptime.Text = Mid(Environment.TickCount / 3600000, 1, 5) & " :Hours"
+        lblCompName.Text = Environment.MachineName.ToString
+        lblSystemRoot.Text = Environment.GetFolderPath(Environment.SpecialFolder.System).ToString
+
+
+        Dim Query As ObjectQuery = New WqlObjectQuery("select * from Win32_OperatingSystem")
+
+        Dim OS As ManagementObjectSearcher = New ManagementObjectSearcher(Query)
+        Dim gos As ManagementObject
+
+        Dim lstr As String
+        Dim lstr2 As String
+
+        lstr = ""
+        lstr2 = ""
+        ' Each result overwrites both labels, so the last one wins; with no results they keep
+        ' "---".
+        For Each gos In OS.Get
+            lstr = gos("Caption")
+            lstr2 = gos("CSDVersion")
+
+
+            lblOsName.Text = lstr
+            lblOsSP.Text = lstr2
+        Next
+
+
+    End Sub
+
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+        Me.Close()
+    End Sub
+
+End Class
