@@ -7,7 +7,7 @@ Public Class frmMain
         Me.Close()
     End Sub
     Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAbout.Click
-        frmAbout.ShowDialog()
+        frmInfo.ShowDialog()
     End Sub
     Private Sub btnBrowseKML_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowseKML.Click
         Try
