@@ -197,7 +197,8 @@ Public Class frmMain
             ' "http://earth.google.com/kml/2.2"  referenced in DTD
             sShapes = Split(Namespc, "/")
 
-            strRelativeVer = sShapes(4)
+            ' A file processed without a namespace keeps the version "0.0".
+            If sShapes.Length > 4 Then strRelativeVer = sShapes(4)
 
             ns.AddNamespace("g", Namespc)
 
@@ -355,9 +356,10 @@ Public Class frmMain
                         shp.ShapeType = ShpfileType.SHP_POLYLINE
                     End If
 
-                    ' Tuples are separated by single spaces. Runs of spaces leave empty tokens,
-                    ' which the check below skips. Each token is "lon,lat[,alt]".
-                    arrPair = Split(coords, " ")
+                    ' Tuples are separated by any white space (spaces, tabs, line breaks). Runs of
+                    ' it leave empty tokens, which the check below skips. Each token is
+                    ' "lon,lat[,alt]".
+                    arrPair = coords.Split()
                     Dim I As Integer
 
                     pgrVertices.Value = 0
@@ -555,7 +557,7 @@ SkipPolylines:
                         shp.ShapeType = ShpfileType.SHP_POINT
                     End If
 
-                    arrPair = Split(coords, " ")
+                    arrPair = coords.Split()
                     Dim I As Integer
 
                     pgrVertices.Value = 0
@@ -917,17 +919,16 @@ SkipPoints:
         Dim response As MsgBoxResult
         sMsg = ""
         DelFileColl = False
-        ' ChangeExtension replaces anything after the last dot in the file name. For example,
-        ' "C:\maps\trail_ply" becomes "C:\maps\trail_ply.dbf". The list only matches strBase plus
-        ' extension when the base name has no dot.
-        sShpFiles(0) = Path.ChangeExtension(sBase, ".shp")
-        sShpFiles(1) = Path.ChangeExtension(sBase, ".dbf")
-        sShpFiles(2) = Path.ChangeExtension(sBase, ".shx")
-        sShpFiles(3) = Path.ChangeExtension(sBase, ".prj")
-        sShpFiles(4) = Path.ChangeExtension(sBase, ".shp.xml")
-        sShpFiles(5) = Path.ChangeExtension(sBase, ".sbn")
-        sShpFiles(6) = Path.ChangeExtension(sBase, ".sbx")
-        sShpFiles(7) = Path.ChangeExtension(sBase, ".kfex")
+        ' Each extension is appended to the base name, so a dotted name such as
+        ' "C:\maps\route.v2_ply" gives "C:\maps\route.v2_ply.dbf".
+        sShpFiles(0) = sBase & ".shp"
+        sShpFiles(1) = sBase & ".dbf"
+        sShpFiles(2) = sBase & ".shx"
+        sShpFiles(3) = sBase & ".prj"
+        sShpFiles(4) = sBase & ".shp.xml"
+        sShpFiles(5) = sBase & ".sbn"
+        sShpFiles(6) = sBase & ".sbx"
+        sShpFiles(7) = sBase & ".kfex"
         For I = sShpFiles.GetLowerBound(0) To sShpFiles.GetUpperBound(0)
             If IO.File.Exists(sShpFiles(I)) Then
                 bFilesExist(I) = True
@@ -972,14 +973,14 @@ SkipPoints:
             srMyFile.Close()
             ' The namespace is found only if "<kml xmlns=" falls within the first 100 characters
             ' read. Anything later, or any other attribute placed before xmlns, gives an empty
-            ' result. InStr and Mid are 1-based.
+            ' result. The start tag itself may close after them. InStr and Mid are 1-based.
             iPosBegin = InStr(New String(carrRes), "<kml xmlns=")
             If iPosBegin <= 0 Then
                 Return ""
             Else
                 iPosEnd = InStr(iPosBegin, New String(carrRes), ">")
                 If iPosEnd <= 0 Then
-                    Return ""
+                    iPosEnd = iNumChars
                 End If
             End If
             strNamespace = Mid(New String(carrRes), iPosBegin, iPosEnd - iPosBegin + 1)
