@@ -87,7 +87,7 @@ Namespace MapWinGIS
         ''' <summary>
         ''' Inserts the point at the index in the shape's last part. An index past the end appends.
         ''' </summary>
-        Public Function InsertPoint(ByVal NewPoint As Point, ByRef PointIndex As Integer) As Boolean
+        Public Function InsertPoint(ByVal NewPoint As Point, ByVal PointIndex As Integer) As Boolean
             If NewPoint Is Nothing Then LastErrorCode = tkINVALID_POINT : Return False
             If Parts.Count = 0 Then Parts.Add(New List(Of Point))
             Dim pts As List(Of Point) = Parts(Parts.Count - 1)
@@ -194,7 +194,7 @@ Namespace MapWinGIS
             Return SaveWhenDone()
         End Function
 
-        Public Function EditInsertField(ByVal NewField As Field, ByRef FieldIndex As Integer) As Boolean
+        Public Function EditInsertField(ByVal NewField As Field, ByVal FieldIndex As Integer) As Boolean
             If FieldIndex < 0 OrElse FieldIndex > mFields.Count Then FieldIndex = mFields.Count
             mFields.Insert(FieldIndex, NewField)
             For Each row As List(Of Object) In mRows
@@ -207,7 +207,7 @@ Namespace MapWinGIS
         ''' Inserts the shape at the index; an index past the end appends. A shape that does not
         ''' fit the shapefile's type, or has too few points for it, is refused.
         ''' </summary>
-        Public Function EditInsertShape(ByVal NewShape As Shape, ByRef ShapeIndex As Integer) As Boolean
+        Public Function EditInsertShape(ByVal NewShape As Shape, ByVal ShapeIndex As Integer) As Boolean
             Dim geom As Geometry
             Try
                 geom = ToGeometry(NewShape)
