@@ -95,6 +95,11 @@ Friend Module Ui
         Return seen
     End Function
 
+    ''' <summary>Raises a control's event as a person's click does, e.g. Raise(box, "OnClick").</summary>
+    Public Sub Raise(ByVal ctl As Control, ByVal sOnEvent As String)
+        ctl.GetType().GetMethod(sOnEvent, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {EventArgs.Empty})
+    End Sub
+
     ''' <summary>Shows the default main form with a file and both types on 2D.</summary>
     Public Sub Prepare(ByVal sFile As String)
         Run(Sub()
