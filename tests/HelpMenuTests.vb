@@ -49,7 +49,7 @@ Public Class HelpMenuTests
         Dim seen As New List(Of String)
         Try
             WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & iPort)
-            Dim boxes As List(Of String) = Ui.Drive(Sub() Main.mnuCheck4Update.PerformClick(), {"OK", "OK", "OK", "Yes", "OK", "OK"},
+            Dim boxes As List(Of String) = Ui.Drive(Sub() Main.mnuCheck4Update.PerformClick(), {},
                 Sub(dlg)
                     Dim frm As frmUpdate = CType(dlg, frmUpdate)
                     File.WriteAllText(sXml, Offer("9.0"))
