@@ -43,7 +43,7 @@ Public Class HelpMenuTests
     Public Sub J8_UpdateCheckAgainstTheUpdateServerStandIn()
         Dim sXml As String = Path.Combine(Kml.NewFolder(), "AppUpdate.xml")
         Dim iPort As Integer = FreePort()
-        Dim server As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(Path.GetDirectoryName(GetType(HelpMenuTests).Assembly.Location), "UpdateServer.exe") & """ " & iPort & " """ & sXml & """") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = False})
+        Dim server As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(Path.GetDirectoryName(GetType(HelpMenuTests).Assembly.Location), "UpdateServer.exe") & """ " & iPort & " """ & sXml & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         server.StandardOutput.ReadLine()    ' it is listening
         Dim sCurrent As String = GetType(frmMain).Assembly.GetName().Version.ToString()
         Dim seen As New List(Of String)
