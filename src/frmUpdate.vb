@@ -24,7 +24,7 @@ Public Class frmUpdate
             'load the xml file from the web
             Dim doc As New Xml.XmlDocument
             doc.XmlResolver = Nothing
-            doc.Load("http://www.sydera.example/files/AppUpdate.xml")
+            doc.Load("https://www.sydera.example/files/AppUpdate.xml")
 
             'get just the node
             Dim nodes As Xml.XmlNodeList

@@ -43,8 +43,11 @@ Public Class HelpMenuTests
     Public Sub J8_UpdateCheckAgainstTheUpdateServerStandIn()
         Dim sXml As String = Path.Combine(Kml.NewFolder(), "AppUpdate.xml")
         Dim iPort As Integer = FreePort()
-        Dim server As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(Path.GetDirectoryName(GetType(HelpMenuTests).Assembly.Location), "UpdateServer.exe") & """ " & iPort & " """ & sXml & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim sPfx As String = Path.ChangeExtension(sXml, ".pfx")
+        Dim server As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(Path.GetDirectoryName(GetType(HelpMenuTests).Assembly.Location), "UpdateServer.exe") & """ " & iPort & " """ & sXml & """ """ & sPfx & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         server.StandardOutput.ReadLine()    ' it is listening
+        ' Its certificate goes into the trust store of the tests' own HOME, as the README says.
+        Process.Start(New ProcessStartInfo("cert-sync", "--user """ & Path.ChangeExtension(sPfx, ".pem") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}).WaitForExit()
         Dim sCurrent As String = GetType(frmMain).Assembly.GetName().Version.ToString()
         Dim seen As New List(Of String)
         Try
