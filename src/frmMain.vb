@@ -641,8 +641,9 @@ SkipPoints:
                 AddBaseSHPs()
 
                 ' The map checkbox is hidden whenever the type is "None" (see the combo handlers).
-                ' The Visible test therefore also requires that this feature type was selected.
-                If lngNumFeaInFileLs > 0 And chkDoPlyMapVis.Checked = True And chkDoPlyMapVis.Visible = True Then
+                ' The Visible test therefore also requires that this feature type was selected, and
+                ' the Done test that its shapefile was written (not skipped by DelFileColl).
+                If lngNumFeaInFileLs > 0 And bPolyDone = True And chkDoPlyMapVis.Checked = True And chkDoPlyMapVis.Visible = True Then
                     With frmMapViewer
                         .txtSHPply.Text = strPathPoly
                         .btnFullPlyExt.Enabled = True
@@ -658,7 +659,7 @@ SkipPoints:
                 Else
                     frmMapViewer.btnFullPlyExt.Enabled = False
                 End If
-                If lngNumFeaInFileTs > 0 And chkDoPntMapVis.Checked = True And chkDoPntMapVis.Visible = True Then
+                If lngNumFeaInFileTs > 0 And bPntDone = True And chkDoPntMapVis.Checked = True And chkDoPntMapVis.Visible = True Then
                     With frmMapViewer
                         .txtSHPpnt.Text = strPathPoint
                         .btnFullPntExt.Enabled = True

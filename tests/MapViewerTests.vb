@@ -63,6 +63,30 @@ Public Class MapViewerTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub J6_ATypeWhoseOldOutputsAreKeptAddsNoLayer()
+        Dim sKml As String = Kml.Write("kept.kml", Kml.ThreeOfEach)
+        File.WriteAllText(GetFullFileNameWoExt(sKml) & "_ply.shp", "old")
+        Ui.Prepare(sKml)
+        Ui.Run(Sub()
+                   Main.chkDoPlyMapVis.Checked = True
+                   Main.chkDoPntMapVis.Checked = True
+               End Sub)
+
+        Assert.Contains("0 out of 3 polyline features", Ui.Convert("No").Last())
+        Ui.Run(Sub()
+                   Assert.Equal("", Ui.Viewer.txtSHPply.Text)
+                   Assert.False(Ui.Viewer.btnFullPlyExt.Enabled)
+                   Assert.True(Ui.Viewer.btnFullPntExt.Enabled)
+               End Sub)
+
+        Assert.Contains("0 out of 3 point features", Ui.Convert("Yes", "No").Last())
+        Ui.Run(Sub()
+                   Assert.True(Ui.Viewer.btnFullPlyExt.Enabled)
+                   Assert.False(Ui.Viewer.btnFullPntExt.Enabled)
+               End Sub)
+    End Sub
+
     Private Shared Sub WriteLayer(ByVal sShp As String, ParamArray features() As Feature)
         NetTopologySuite.IO.Esri.Shapefile.WriteAllFeatures(features, sShp)
     End Sub
