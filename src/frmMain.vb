@@ -369,14 +369,15 @@ Public Class frmMain
                         If arrPair(I) <> "" Then
                             If I Mod 5 = 0 Then Application.DoEvents()
                             arrPt = Split(arrPair(I), ",")
-                            ' KML lists longitude first, so x is longitude and y is latitude.
-                            xx = CSng(arrPt(0))
-                            yy = CSng(arrPt(1))
+                            ' KML lists longitude first, so x is longitude and y is latitude. Its numbers
+                            ' always use a dot, whatever the locale, so they are read invariantly.
+                            xx = Single.Parse(arrPt(0), Globalization.CultureInfo.InvariantCulture)
+                            yy = Single.Parse(arrPt(1), Globalization.CultureInfo.InvariantCulture)
                             ptc = New Point
                             ptc.x = xx
                             ptc.y = yy
                             If arrPt.Length >= 3 Then
-                                zz = CSng(arrPt(2))
+                                zz = Single.Parse(arrPt(2), Globalization.CultureInfo.InvariantCulture)
                                 ' Z is scaled, then offset. For example, altitude 120 with factor
                                 ' 2 and pad 10 gives 250. The defaults of 1 and 0 leave Z
                                 ' unchanged. A tuple with only two values never sets Z.
@@ -567,13 +568,13 @@ SkipPolylines:
                         If arrPair(I) <> "" Then
                             If I Mod 5 = 0 Then Application.DoEvents()
                             arrPt = Split(arrPair(I), ",")
-                            xx = CSng(arrPt(0))
-                            yy = CSng(arrPt(1))
+                            xx = Single.Parse(arrPt(0), Globalization.CultureInfo.InvariantCulture)
+                            yy = Single.Parse(arrPt(1), Globalization.CultureInfo.InvariantCulture)
                             ptc = New Point
                             ptc.x = xx
                             ptc.y = yy
                             If arrPt.Length >= 3 Then
-                                zz = CSng(arrPt(2))
+                                zz = Single.Parse(arrPt(2), Globalization.CultureInfo.InvariantCulture)
                                 ptc.Z = (zz * sngZfacPoint) + sngZpadPoint
                             End If
                             If shp.InsertPoint(ptc, I) = False Then

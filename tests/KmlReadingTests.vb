@@ -38,6 +38,27 @@ Public Class KmlReadingTests
     End Sub
 
     <Fact>
+    Public Sub DotDecimalsReadTheSameUnderACommaDecimalLocale()
+        Dim sKml As String = Kml.Write("decimals.kml",
+            "<Placemark><LineString><coordinates>1.5,2.25,0.5 3.75,4.5</coordinates></LineString></Placemark>" &
+            "<Placemark><Point><coordinates>20.5,30.25</coordinates></Point></Placemark>")
+        Ui.Prepare(sKml)
+        Dim culture As Globalization.CultureInfo = Nothing
+        Ui.Run(Sub()
+                   culture = Threading.Thread.CurrentThread.CurrentCulture
+                   Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+               End Sub)
+        Try
+            Assert.Contains("successfully converted", Ui.Convert().Single())
+        Finally
+            Ui.Run(Sub() Threading.Thread.CurrentThread.CurrentCulture = culture)
+        End Try
+
+        Assert.Equal({"1.5,2.25 3.75,4.5"}, Kml.ReadBack(Path.ChangeExtension(sKml, Nothing) & "_ply.shp").Select(AddressOf Kml.Coords))
+        Assert.Equal({"20.5,30.25"}, Kml.ReadBack(Path.ChangeExtension(sKml, Nothing) & "_pnt.shp").Select(AddressOf Kml.Coords))
+    End Sub
+
+    <Fact>
     Public Sub ADottedNameAsksAboutAndDeletesOnlyItsOwnOutputs()
         Dim sKml As String = Kml.Write("route.v2.kml", TwoLines)
         Dim sFolder As String = Path.GetDirectoryName(sKml)
