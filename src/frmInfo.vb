@@ -15,8 +15,9 @@ Public Class frmInfo
         lblUser.Text = Environment.UserName.ToString()
         lblRuntime.Text = Environment.Version.ToString
         ' "/" divides as floating point and Mid keeps five characters: 5000000 ms gives 1.388
-        ' hours.
-        lblUptime.Text = Mid(Environment.TickCount / 3600000, 1, 5) & " :Hours"
+        ' hours. The mask reads the tick count as unsigned, so it does not turn negative after
+        ' 24.9 days.
+        lblUptime.Text = Mid((Environment.TickCount And &HFFFFFFFFL) / 3600000, 1, 5) & " :Hours"
         lblCompName.Text = Environment.MachineName.ToString
         lblSystemRoot.Text = Environment.GetFolderPath(Environment.SpecialFolder.System).ToString
 

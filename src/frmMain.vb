@@ -171,9 +171,13 @@ Public Class frmMain
             xmlr = New XmlTextReader(sr)
             ' With no resolver, external DTDs and entities referenced by the file are not fetched.
             xmlr.XmlResolver = Nothing
-            nDoc.Load(xmlr)
-            ' Load has read the whole document into memory, so the stream can be closed here.
-            fs.Close()
+            Try
+                nDoc.Load(xmlr)
+            Finally
+                ' Load has read the whole document into memory, or failed on it, so the stream
+                ' can be closed here.
+                fs.Close()
+            End Try
 
             Namespc = ""
             strRelativeVer = "0.0"
@@ -1067,11 +1071,9 @@ SkipPoints:
                     ' extracted. If there is no such entry, the result stays False.
                     ' FileMode.Create overwrites any earlier extraction.
                     If ext = ".KML" And ze.CompressedSize > 0 Then
-                        Dim strm As System.IO.Stream = zf.GetInputStream(ze)
-                        Dim fout As New System.IO.FileStream(output, System.IO.FileMode.Create)
-                        CopyStreamContents(strm, fout)
-                        fout.Close()
-                        strm.Close()
+                        Using strm As System.IO.Stream = zf.GetInputStream(ze), fout As New System.IO.FileStream(output, System.IO.FileMode.Create)
+                            CopyStreamContents(strm, fout)
+                        End Using
                         UnZipMyFileSharp = True
                         Exit For
                     End If
@@ -1079,11 +1081,12 @@ SkipPoints:
             Else
                 UnZipMyFileSharp = False
             End If
-            zf.Close()
         Catch ex As Exception
             UnZipMyFileSharp = False
             Console.Write(ex.GetBaseException.ToString & "<-->" & ex.ToString)
             Exit Function
+        Finally
+            zf.Close()
         End Try
     End Function
     Private Sub cboPlyType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboPlyType.SelectedIndexChanged
