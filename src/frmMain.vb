@@ -877,7 +877,7 @@ SkipPoints:
             Dim NewMutex As Boolean
             Dim AppMtx As New System.Threading.Mutex(True, "Global\SydeRa_Software_KMLFeatureExtractor", NewMutex)
             bProgIsFullVer = QueryIsFullProgram()
-            Call ProcCrunkness(bProgIsFullVer)
+            Call SetProgTitle(bProgIsFullVer)
             ' bProgIsFullVer is set first because these assignments fire the SelectedIndexChanged
             ' handlers, which check it for the 3D option.
             Me.cboPlyType.SelectedIndex = 1

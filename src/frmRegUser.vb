@@ -216,7 +216,7 @@ Public Class frmRegUser
                             MsgBoxStyle.Information, "User Registration was Successful")
 
                         'Process the menu items according to the full program
-                        ProcCrunkness(True)
+                        SetProgTitle(True)
 
                         'Close this form
                         Me.Close()

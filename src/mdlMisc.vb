@@ -186,9 +186,9 @@ Module mdlMisc
 
     End Sub
 
-    Public Sub ProcCrunkness(ByVal bCrunk As Boolean)
+    Public Sub SetProgTitle(ByVal bFullVer As Boolean)
         'Set program title text
-        If bCrunk Then
+        If bFullVer Then
             My.Forms.frmMain.Text = "KML Feature Extractor Plus"
         Else
             My.Forms.frmMain.Text = "KML Feature Extractor"
