@@ -149,7 +149,7 @@ Public Class frmMain
                 If IO.File.Exists(outputFile) Then
                     response = MsgBox("In order to process a KMZ file the following must be deleted:" & vbCrLf & vbCrLf & _
                          outputFile & vbCrLf + vbCrLf + "Is it ok to delete this file?", _
-                         MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.DefaultButton2 + MsgBoxStyle.OkCancel + MsgBoxStyle.Question, "Delete file?")
+                         MsgBoxStyle.YesNoCancel + MsgBoxStyle.DefaultButton2 + MsgBoxStyle.Question, "Delete file?")
                     If response = MsgBoxResult.Yes Then
                         If IO.File.Exists(outputFile) Then IO.File.Delete(outputFile)
                     Else
@@ -185,12 +185,12 @@ Public Class frmMain
 
             Namespc = GetTheNameSpace(strPathKML)
             If Namespc = "" Then
-                ' This uses the same sum as the KMZ prompt: 2 + 1 gives a Yes/No/Cancel box with
-                ' No as the default, and only Yes goes on. Any early Exit Sub still passes through
-                ' the Finally block, which re-enables the controls.
+                ' Like the KMZ prompt, this is a Yes/No/Cancel box with No as the default, and
+                ' only Yes goes on. Any early Exit Sub still passes through the Finally block, which
+                ' re-enables the controls.
                 response = MsgBox("This does not appear to be a valid KML/KMZ file." & vbCrLf & _
-                    "Do you want to attempt to process it anyway?", MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.DefaultButton2 + _
-                    MsgBoxStyle.OkCancel + MsgBoxStyle.Question, "Invalid KML/KMZ")
+                    "Do you want to attempt to process it anyway?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.DefaultButton2 + _
+                    MsgBoxStyle.Question, "Invalid KML/KMZ")
                 If response <> MsgBoxResult.Yes Then Exit Sub
             End If
 
