@@ -145,7 +145,7 @@ Public Class frmMain
 
             If strExt = ".KMZ" Then
                 ' Unzip the file
-                outputFile = Path.ChangeExtension(strPathKML, ".kfex")
+                outputFile = Path.ChangeExtension(strPathKML, sTmpExt)
                 If IO.File.Exists(outputFile) Then
                     response = MsgBox("In order to process a KMZ file the following must be deleted:" & vbCrLf & vbCrLf & _
                          outputFile & vbCrLf + vbCrLf + "Is it ok to delete this file?", _
@@ -934,7 +934,7 @@ SkipPoints:
         sShpFiles(4) = sBase & ".shp.xml"
         sShpFiles(5) = sBase & ".sbn"
         sShpFiles(6) = sBase & ".sbx"
-        sShpFiles(7) = sBase & ".kfex"
+        sShpFiles(7) = sBase & sTmpExt
         For I = sShpFiles.GetLowerBound(0) To sShpFiles.GetUpperBound(0)
             If IO.File.Exists(sShpFiles(I)) Then
                 bFilesExist(I) = True
@@ -1055,7 +1055,7 @@ SkipPoints:
         Dim zf As ICSharpCode.SharpZipLib.Zip.ZipFile
         Dim rststr As String, output As String
         UnZipMyFileSharp = False
-        output = IO.Path.ChangeExtension(sFullZipPathAndName, ".kfex")
+        output = IO.Path.ChangeExtension(sFullZipPathAndName, sTmpExt)
         Try
             zf = New ICSharpCode.SharpZipLib.Zip.ZipFile(sFullZipPathAndName)
         Catch ex As Exception

@@ -15,8 +15,8 @@ Module mdlMisc
     Public bProgIsFullVer As Boolean
     Const sRegInfoPath As String = "SOFTWARE\\BrariLor\\KMLFeatureExtractor\\1.0\\Registration"
     ''' <summary>
-    ''' Temporary outputs use this extension and are renamed or copied to .shp afterwards, so an
-    ''' existing shapefile with the same name is not touched while writing.
+    ''' The KML taken out of a KMZ is written beside it under this extension, and removed after
+    ''' the conversion.
     ''' </summary>
     Public Const sTmpExt As String = ".kfex"   'name invalid for shapefiles - prevents overwrite error
 
@@ -244,7 +244,7 @@ Module mdlMisc
                     End If
                 Next
                 ' The raised error is caught by the Catch below, so the caller only sees False.
-                If Not bFieldExists Then Err.Raise(-2147220934, "Could not find the field '" & sCurField & "'  Cannot import coloring scheme.") : LoadColSchemeFromFile = False : Exit Function
+                If Not bFieldExists Then Err.Raise(vbObjectError + 570, "Could not find the field '" & sCurField & "'  Cannot import coloring scheme.") : LoadColSchemeFromFile = False : Exit Function
                 'fix ShapefileColorScheme.Key
                 pCS.Key = xmlScheme.Attributes("Key").InnerText
                 For i = 0 To xmlScheme.ChildNodes.Count - 1
@@ -262,7 +262,7 @@ Module mdlMisc
                 Next
                 ' Must be set before ApplyLegendColors so the scheme targets this layer.
                 pCS.LayerHandle = lyHandle
-                If Not oMap.ApplyLegendColors(pCS) Then Err.Raise(-2147221204, , "There was an error in adding the color scheme.") 'apply scheme to map
+                If Not oMap.ApplyLegendColors(pCS) Then Err.Raise(vbObjectError + 300, , "There was an error in adding the color scheme.") 'apply scheme to map
                 LoadColSchemeFromFile = True
                 Exit Function
 
