@@ -107,14 +107,14 @@ Public Class frmRegUser
                 "application. However, for those users who require additional features, " & _
                 "the registered version will provide more benefits. Asides from having all " & _
                 "the features of the freeware version, the registered version contains the following features: " & _
-                ChrW(13) & ChrW(10) & ChrW(13) & ChrW(10) & _
+                vbCrLf & vbCrLf & _
         "1. Extract all polyline and point features in a KML file. " & _
-        "(The freeware version is limited to two features of each type of feature)  " & ChrW(13) & ChrW(10) & ChrW(13) & ChrW(10) & _
-        "2. Extract 3D features from KML/KMZ files (The freeware version is limited to only 2D)  " & ChrW(13) & ChrW(10) & ChrW(13) & ChrW(10) & _
-        "3. Interpolate between points to make geodesic paths. (Freeware version is limited to straight connections) [Future feature]  " & ChrW(13) & ChrW(10) & ChrW(13) & ChrW(10) & _
-        "4. Combine features of MultiGeometry into one feature. (Freeware version is limited to one feature per line segment) [Future feature]  " & ChrW(13) & ChrW(10) & ChrW(13) & ChrW(10) & _
-        "5. Full technical support for 1 year after purchase.  " & ChrW(13) & ChrW(10) & ChrW(13) & ChrW(10) & _
-        "6. Free updates/upgrades for 1 year after purchase.  " & ChrW(13) & ChrW(10) & ChrW(13) & ChrW(10) & _
+        "(The freeware version is limited to two features of each type of feature)  " & vbCrLf & vbCrLf & _
+        "2. Extract 3D features from KML/KMZ files (The freeware version is limited to only 2D)  " & vbCrLf & vbCrLf & _
+        "3. Interpolate between points to make geodesic paths. (Freeware version is limited to straight connections) [Future feature]  " & vbCrLf & vbCrLf & _
+        "4. Combine features of MultiGeometry into one feature. (Freeware version is limited to one feature per line segment) [Future feature]  " & vbCrLf & vbCrLf & _
+        "5. Full technical support for 1 year after purchase.  " & vbCrLf & vbCrLf & _
+        "6. Free updates/upgrades for 1 year after purchase.  " & vbCrLf & vbCrLf & _
         "Please visit the official website to purchase a registration code. " & _
                 "There are various payment options such as credit card, check, money order, etc."
 
@@ -188,9 +188,9 @@ Public Class frmRegUser
                         ' The save reported success but QueryIsFullProgram did not confirm it, so
                         ' the free edition stays in force and both fields are cleared for another
                         ' try.
-                        MsgBox("There was a problem in saving your User Id and " & ChrW(13) & ChrW(10) & _
-                            "Registration Code." & ChrW(13) & ChrW(10) & _
-                            "Please try again and if still does not work then send an email to" & ChrW(13) & ChrW(10) & _
+                        MsgBox("There was a problem in saving your User Id and " & vbCrLf & _
+                            "Registration Code." & vbCrLf & _
+                            "Please try again and if still does not work then send an email to" & vbCrLf & _
                             "SydeRa Software.", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, _
                             "Invalid Entries")
 
@@ -207,11 +207,11 @@ Public Class frmRegUser
                         ' matching code, a successful save and a confirming QueryIsFullProgram, in
                         ' that order.
                         MsgBox("Congratulations! The features of KML Feature Extractor Plus are now available" & _
-                            ChrW(13) & ChrW(10) & _
-                            "for your use. It is recommended that you exit the program and" & ChrW(13) & ChrW(10) & _
+                            vbCrLf & _
+                            "for your use. It is recommended that you exit the program and" & vbCrLf & _
                             "restart it for all the features to be available." & _
-                            ChrW(13) & ChrW(10) & ChrW(13) & ChrW(10) & _
-                            "If you have any suggestions or comments feel free to send an email" & ChrW(13) & ChrW(10) & _
+                            vbCrLf & vbCrLf & _
+                            "If you have any suggestions or comments feel free to send an email" & vbCrLf & _
                             "to SydeRa Software.", MsgBoxStyle.OkOnly + _
                             MsgBoxStyle.Information, "User Registration was Successful")
 
@@ -228,9 +228,9 @@ Public Class frmRegUser
                     'so the program is still the freeware version
                     bProgIsFullVer = False
 
-                    MsgBox("There was a problem in saving your User ID and " & ChrW(13) & ChrW(10) & _
-                        "Registration Code." & ChrW(13) & ChrW(10) & _
-                        "Please try again and if still does not work then send an email to" & ChrW(13) & ChrW(10) & _
+                    MsgBox("There was a problem in saving your User ID and " & vbCrLf & _
+                        "Registration Code." & vbCrLf & _
+                        "Please try again and if still does not work then send an email to" & vbCrLf & _
                         "SydeRa Software.", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, _
                         "Invalid Entries")
 
@@ -245,8 +245,8 @@ Public Class frmRegUser
                 bProgIsFullVer = False
 
                 MsgBox("The combination of User ID and Registration Code is invalid." & _
-                    ChrW(13) & ChrW(10) & "Please try again. Don't forget that both " & _
-                    "the User ID and the" & ChrW(13) & ChrW(10) & "Registration Code are case sensitive.", _
+                    vbCrLf & "Please try again. Don't forget that both " & _
+                    "the User ID and the" & vbCrLf & "Registration Code are case sensitive.", _
                     MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, "Invalid Entries")
 
                 ' Both fields are cleared after a mismatch, so the next attempt starts from empty
@@ -264,7 +264,7 @@ Public Class frmRegUser
             ' in force and closes the dialog instead of allowing a retry.
             bProgIsFullVer = False
 
-            MsgBox("An error has occurred while trying to register the program." & ChrW(13) & ChrW(10) & _
+            MsgBox("An error has occurred while trying to register the program." & vbCrLf & _
                 ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, Me.Text)
 
             Me.Close()
