@@ -12,14 +12,14 @@ Public Class frmInfo
 
     Private Sub LoadSysInfo()
         lblOsVersion.Text = Environment.OSVersion.ToString()
-        lblUser.Text = Environment.UserName.ToString()
+        lblUser.Text = Environment.UserName
         lblRuntime.Text = Environment.Version.ToString
         ' "/" divides as floating point and Mid keeps five characters: 5000000 ms gives 1.388
         ' hours. The mask reads the tick count as unsigned, so it does not turn negative after
         ' 24.9 days.
         lblUptime.Text = Mid((Environment.TickCount And &HFFFFFFFFL) / 3600000, 1, 5) & " :Hours"
-        lblCompName.Text = Environment.MachineName.ToString
-        lblSystemRoot.Text = Environment.GetFolderPath(Environment.SpecialFolder.System).ToString
+        lblCompName.Text = Environment.MachineName
+        lblSystemRoot.Text = Environment.GetFolderPath(Environment.SpecialFolder.System)
 
 
         Dim Query As ObjectQuery = New WqlObjectQuery("select * from Win32_OperatingSystem")
@@ -27,20 +27,11 @@ Public Class frmInfo
         Dim OS As ManagementObjectSearcher = New ManagementObjectSearcher(Query)
         Dim gos As ManagementObject
 
-        Dim lstr As String
-        Dim lstr2 As String
-
-        lstr = ""
-        lstr2 = ""
         ' Each result overwrites both labels, so the last one wins; with no results they keep
         ' "---".
         For Each gos In OS.Get
-            lstr = gos("Caption")
-            lstr2 = gos("CSDVersion")
-
-
-            lblOsName.Text = lstr
-            lblOsSP.Text = lstr2
+            lblOsName.Text = gos("Caption")
+            lblOsSP.Text = gos("CSDVersion")
         Next
 
 

@@ -392,7 +392,7 @@ Public Class frmMain
                             End If
                         End If
                         ' Update progress bar
-                        pgrVertices.Value = (CDbl(I + 1) / CDbl(arrPair.Length)) * 100
+                        pgrVertices.Value = ((I + 1) / arrPair.Length) * 100
                     Next
 
                     ' The shape and its attribute row share the index nCtr, so each row describes
@@ -412,7 +412,7 @@ Public Class frmMain
                     shpPoly.EditCellValue(4, nCtr, strALTmode)
 
                     ' Update progress bar
-                    pgrFeatures.Value = (CDbl(nCtr + 1) / CDbl(lngNumFeaInFileLs)) * 100
+                    pgrFeatures.Value = ((nCtr + 1) / lngNumFeaInFileLs) * 100
                     nCtr += 1
 
                 Next
@@ -586,7 +586,7 @@ SkipPolylines:
                             End If
                         End If
                         ' Update progress bar
-                        pgrVertices.Value = (CDbl(I + 1) / CDbl(arrPair.Length)) * 100
+                        pgrVertices.Value = ((I + 1) / arrPair.Length) * 100
                     Next
                     If shpPoint.EditInsertShape(shp, nCtr) = False Then
                         Err.Raise(vbObjectError + 330, , shpPoint.ErrorMsg(shpPoint.LastErrorCode))
@@ -600,7 +600,7 @@ SkipPolylines:
                     shpPoint.EditCellValue(4, nCtr, strALTmode)
 
                     ' Update progress bar
-                    pgrFeatures.Value = (CDbl(nCtr + 1) / CDbl(lngNumFeaInFileTs)) * 100
+                    pgrFeatures.Value = ((nCtr + 1) / lngNumFeaInFileTs) * 100
                     nCtr += 1
                 Next
                 shpPoint.StopEditingShapes()
@@ -833,41 +833,24 @@ SkipPoints:
     Private Sub SetLineColor(ByVal lyHandle As Integer)
         With frmMapViewer
 
-            Dim R As Integer, G As Integer, B As Integer, Col As UInteger
-            R = 255
-            G = 0
-            B = 0
-
             ' RGB puts red in the low byte, so (255, 0, 0) is 255, and (0, 0, 255) below is
             ' 16711680.
-            Col = System.Convert.ToUInt32(RGB(R, G, B))
-            .mapMain.ShapeLayerLineColor(lyHandle) = Col
+            .mapMain.ShapeLayerLineColor(lyHandle) = System.Convert.ToUInt32(RGB(255, 0, 0))
 
         End With
     End Sub
     Private Sub SetPointColorAndSize(ByVal lyHandle As Integer)
         With frmMapViewer
 
-            Dim R As Integer, G As Integer, B As Integer, Col As UInteger
-            R = 0
-            G = 0
-            B = 255
-
-            Col = System.Convert.ToUInt32(RGB(R, G, B))
-            .mapMain.ShapeLayerPointColor(lyHandle) = Col
+            .mapMain.ShapeLayerPointColor(lyHandle) = System.Convert.ToUInt32(RGB(0, 0, 255))
             .mapMain.ShapeLayerPointSize(lyHandle) = 8
             .mapMain.ShapeLayerPointType(lyHandle) = tkPointType.ptCircle
 
         End With
     End Sub
     Private Sub SetPolygonOutlineColor(ByVal lyHandle As Integer)
-        Dim R As Integer, G As Integer, B As Integer, Col As System.Drawing.Color
-        R = 255
-        G = 0
-        B = 0
-        Col = System.Drawing.Color.LightGray
         With frmMapViewer
-            .mapMain.ShapeLayerLineColor(lyHandle) = ColorToUInteger(Col)
+            .mapMain.ShapeLayerLineColor(lyHandle) = ColorToUInteger(System.Drawing.Color.LightGray)
         End With
     End Sub
 
