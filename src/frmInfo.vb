@@ -24,14 +24,14 @@ Public Class frmInfo
 
         Dim Query As ObjectQuery = New WqlObjectQuery("select * from Win32_OperatingSystem")
 
-        Dim OS As ManagementObjectSearcher = New ManagementObjectSearcher(Query)
-        Dim gos As ManagementObject
+        Dim Searcher As ManagementObjectSearcher = New ManagementObjectSearcher(Query)
+        Dim OsObj As ManagementObject
 
         ' Each result overwrites both labels, so the last one wins; with no results they keep
         ' "---".
-        For Each gos In OS.Get
-            lblOsName.Text = gos("Caption")
-            lblOsSP.Text = gos("CSDVersion")
+        For Each OsObj In Searcher.Get
+            lblOsName.Text = OsObj("Caption")
+            lblOsSP.Text = OsObj("CSDVersion")
         Next
 
 

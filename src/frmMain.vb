@@ -42,7 +42,7 @@ Public Class frmMain
             Dim sr As StreamReader
             Dim xmlr As XmlTextReader
             Dim nDoc As XmlDocument
-            Dim Namespc As String, sShapes() As String, nls As XmlNodeList, nlt As XmlNodeList, nl As XmlNode, nName As XmlNode, nKML As XmlNode
+            Dim Namespc As String, sNsParts() As String, nls As XmlNodeList, nlt As XmlNodeList, nl As XmlNode, nName As XmlNode, nAltMode As XmlNode
             Dim shpPoly As Shapefile, shpPoint As Shapefile
             Dim strExt As String, strPathKML As String, strPathPoly As String, strPathPoint As String, ns As XmlNamespaceManager, strRelativeVer As String, response As MsgBoxResult
             Dim lngNumFeaInFileLs As Integer, lngNumFeaInFileTs As Integer, lngNumFeaInFile As Integer
@@ -199,10 +199,10 @@ Public Class frmMain
             ' "http://www.opengis.net/kml/2.2"  referenced in DTD
             ' "http://earth.google.com/kml/2.1" ?
             ' "http://earth.google.com/kml/2.2"  referenced in DTD
-            sShapes = Split(Namespc, "/")
+            sNsParts = Split(Namespc, "/")
 
             ' A file processed without a namespace keeps the version "0.0".
-            If sShapes.Length > 4 Then strRelativeVer = sShapes(4)
+            If sNsParts.Length > 4 Then strRelativeVer = sNsParts(4)
 
             ns.AddNamespace("g", Namespc)
 
@@ -329,10 +329,10 @@ Public Class frmMain
                     End If
                     Console.WriteLine(nCtr & " description: " & strDescription)
 
-                    nKML = nl.SelectSingleNode("./g:altitudeMode", ns)
+                    nAltMode = nl.SelectSingleNode("./g:altitudeMode", ns)
                     Dim strALTmode As String
-                    If Not nKML Is Nothing Then
-                        strALTmode = nKML.InnerText
+                    If Not nAltMode Is Nothing Then
+                        strALTmode = nAltMode.InnerText
                     Else
                         strALTmode = "N/A"
                     End If
@@ -534,10 +534,10 @@ SkipPolylines:
                     End If
                     Console.WriteLine(nCtr & " description: " & strDescription)
 
-                    nKML = nl.SelectSingleNode("./g:altitudeMode", ns)
+                    nAltMode = nl.SelectSingleNode("./g:altitudeMode", ns)
                     Dim strALTmode As String
-                    If Not nKML Is Nothing Then
-                        strALTmode = nKML.InnerText
+                    If Not nAltMode Is Nothing Then
+                        strALTmode = nAltMode.InnerText
                     Else
                         strALTmode = "N/A"
                     End If
@@ -778,24 +778,24 @@ SkipPoints:
         sAPP = My.Application.Info.DirectoryPath
         sAPP = AddBackslash(sAPP)
 
-        Dim sStub As String
+        Dim sShpDir As String
         ' The base layers are looked for in a Shapefiles folder beside the executable. A missing
         ' file only disables its checkbox.
-        sStub = sAPP & "Shapefiles" & "\"
+        sShpDir = sAPP & "Shapefiles" & "\"
 
-        If IO.File.Exists(sStub & "world_adm0.shp") Then
+        If IO.File.Exists(sShpDir & "world_adm0.shp") Then
 
 
             Dim iHandle As Integer
             shpMain = New Shapefile
-            shpMain.Open(sStub & "world_adm0.shp")
+            shpMain.Open(sShpDir & "world_adm0.shp")
 
             iHandle = frmMapViewer.mapMain.AddLayer(shpMain, True)
 
             SetPolygonOutlineColor(iHandle)
 
-            If IO.File.Exists(sStub & "world_adm0.mwleg") Then
-                If LoadColSchemeFromFile(sStub & _
+            If IO.File.Exists(sShpDir & "world_adm0.mwleg") Then
+                If LoadColSchemeFromFile(sShpDir & _
                     "world_adm0.mwleg", _
                     frmMapViewer.mapMain, iHandle, shpMain) = False Then
                     MsgBox("The color scheme file was not processed but the shapefile " & _
@@ -814,11 +814,11 @@ SkipPoints:
         End If
 
         'Try to add lat/lon grid
-        If IO.File.Exists(sStub & "latlong.shp") Then
+        If IO.File.Exists(sShpDir & "latlong.shp") Then
             Dim iHandle As Integer
             Dim shpLatLon As Shapefile
             shpLatLon = New Shapefile
-            shpLatLon.Open(sStub & "latlong.shp")
+            shpLatLon.Open(sShpDir & "latlong.shp")
             iHandle = frmMapViewer.mapMain.AddLayer(shpLatLon, True)
             ' The grid is loaded but starts hidden, matching the unchecked box.
             frmMapViewer.mapMain.LayerVisible(iHandle) = False
@@ -878,13 +878,13 @@ SkipPoints:
             oToolTip.SetToolTip(Me.btnExit, "Exit the application")
 
             ' Load the kml file if associated from shell
-            Dim sExes() As String
-            sExes = System.Environment.GetCommandLineArgs
+            Dim sArgs() As String
+            sArgs = System.Environment.GetCommandLineArgs
             ' Element 0 is the executable path, so element 1 is the first argument, such as a file
             ' opened from the shell.
-            If sExes Is Nothing = False And sExes.Length >= 2 Then
+            If sArgs Is Nothing = False And sArgs.Length >= 2 Then
                 Dim sFileToShell As String
-                sFileToShell = sExes(1)
+                sFileToShell = sArgs(1)
                 If IO.File.Exists(sFileToShell) Then
                     txtKMLFile.Text = sFileToShell
                 End If
@@ -1036,7 +1036,7 @@ SkipPoints:
     ''' </summary>
     Private Function UnZipMyFileSharp(ByVal sFullZipPathAndName As String) As Boolean
         Dim zf As ICSharpCode.SharpZipLib.Zip.ZipFile
-        Dim rststr As String, output As String
+        Dim strEntryName As String, output As String
         UnZipMyFileSharp = False
         output = IO.Path.ChangeExtension(sFullZipPathAndName, sTmpExt)
         Try
@@ -1048,8 +1048,8 @@ SkipPoints:
         Try
             If zf.Count > 0 Then
                 For Each ze As ICSharpCode.SharpZipLib.Zip.ZipEntry In zf
-                    rststr = Path.GetFileName(ze.Name)
-                    Dim ext As String = IO.Path.GetExtension(rststr).ToUpper
+                    strEntryName = Path.GetFileName(ze.Name)
+                    Dim ext As String = IO.Path.GetExtension(strEntryName).ToUpper
                     ' Only the first entry with a .kml extension and a non-zero compressed size is
                     ' extracted. If there is no such entry, the result stays False.
                     ' FileMode.Create overwrites any earlier extraction.

@@ -40,43 +40,43 @@ Public Class frmUpdate
                     Err.Raise(vbObjectError + 500, , "Could not locate the proper AppTitle or AppId")
                 End If
             End If
-            Dim temp As Xml.XmlNode = nodes.Item(0)
+            Dim appNode As Xml.XmlNode = nodes.Item(0)
 
             'parse all of the nodes
 
-            Dim a As Xml.XmlNode
-            a = temp.SelectSingleNode("Name")
-            If a Is Nothing Then
+            Dim node As Xml.XmlNode
+            node = appNode.SelectSingleNode("Name")
+            If node Is Nothing Then
                 sName = ""
             Else
-                sName = a.InnerText.Trim
+                sName = node.InnerText.Trim
             End If
 
             'Get the version from the web
-            a = temp.SelectSingleNode("LatestVersion")
-            If a Is Nothing Then
+            node = appNode.SelectSingleNode("LatestVersion")
+            If node Is Nothing Then
                 sWebVer = ""
             Else
-                sWebVer = a.InnerText.Trim
+                sWebVer = node.InnerText.Trim
             End If
             If sWebVer = "" Then
                 Err.Raise(vbObjectError + 580, , "Error in retrieving web version.")
             End If
 
             'Get download link
-            a = temp.SelectSingleNode("DownloadURL")
-            If a Is Nothing Then
+            node = appNode.SelectSingleNode("DownloadURL")
+            If node Is Nothing Then
                 sDownloadURL = ""
             Else
-                sDownloadURL = a.InnerText.Trim
+                sDownloadURL = node.InnerText.Trim
             End If
 
             'Get news for the version
-            a = temp.SelectSingleNode("News")
-            If a Is Nothing Then
+            node = appNode.SelectSingleNode("News")
+            If node Is Nothing Then
                 sNews = ""
             Else
-                sNews = a.InnerText.Trim
+                sNews = node.InnerText.Trim
             End If
 
             strCurrent = Application.ProductVersion
@@ -133,15 +133,15 @@ Public Class frmUpdate
                 (downloadUri.Scheme <> Uri.UriSchemeHttp AndAlso downloadUri.Scheme <> Uri.UriSchemeHttps) Then
                 Err.Raise(vbObjectError + 730, , "Invalid download link.")
             End If
-            Dim temp As MsgBoxResult
+            Dim response As MsgBoxResult
 
-            temp = MsgBox("This feature will download the installer package for the" & vbNewLine & _
+            response = MsgBox("This feature will download the installer package for the" & vbNewLine & _
             "new version of KML Feature Extractor. After the download" & vbNewLine & _
             "is complete, please exit the current running version of" & vbNewLine & _
             "KML Feature Extractor before installing the new version." & vbNewLine & vbNewLine & _
             "Would you like to continue with the download?", _
             MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, "Download New Version?")
-            If temp = MsgBoxResult.Yes Then
+            If response = MsgBoxResult.Yes Then
                 mdlMisc.MyExec(downloadUri.AbsoluteUri)
             End If
             Me.Cursor = Cursors.Default

@@ -104,12 +104,12 @@ Public Class MapViewerTests
 
     <Fact>
     Public Sub J6_BaseLayersBesideTheProgramShowInTheirSchemeAndFollowTheirBoxes()
-        Dim sStub As String = Path.Combine(Path.GetDirectoryName(GetType(frmMain).Assembly.Location), "Shapefiles")
-        Directory.CreateDirectory(sStub)
+        Dim sShpDir As String = Path.Combine(Path.GetDirectoryName(GetType(frmMain).Assembly.Location), "Shapefiles")
+        Directory.CreateDirectory(sShpDir)
         Try
-            WriteLayer(Path.Combine(sStub, "world_adm0.shp"), Country("Sea", -100, -100, 200), Country("Land", 0, 0, 50))
-            File.WriteAllText(Path.Combine(sStub, "world_adm0.mwleg"), String.Format(Legend, "name"))
-            WriteLayer(Path.Combine(sStub, "latlong.shp"), New Feature(New GeometryFactory().CreateLineString({New Coordinate(-90, 0), New Coordinate(90, 0)}), New AttributesTable From {{"ID", 1}}))
+            WriteLayer(Path.Combine(sShpDir, "world_adm0.shp"), Country("Sea", -100, -100, 200), Country("Land", 0, 0, 50))
+            File.WriteAllText(Path.Combine(sShpDir, "world_adm0.mwleg"), String.Format(Legend, "name"))
+            WriteLayer(Path.Combine(sShpDir, "latlong.shp"), New Feature(New GeometryFactory().CreateLineString({New Coordinate(-90, 0), New Coordinate(90, 0)}), New AttributesTable From {{"ID", 1}}))
             Assert.Empty(Convert(Kml.Write("base.kml", Kml.ThreeOfEach), True).Where(Function(s) s.Contains("color scheme")))
 
             Ui.Run(Sub()
@@ -134,8 +134,8 @@ Public Class MapViewerTests
                    End Sub)
 
             ' A scheme that cannot be applied is said, and the countries still load.
-            File.WriteAllText(Path.Combine(sStub, "world_adm0.mwleg"), String.Format(Legend, "POP"))
-            File.Delete(Path.Combine(sStub, "latlong.shp"))
+            File.WriteAllText(Path.Combine(sShpDir, "world_adm0.mwleg"), String.Format(Legend, "POP"))
+            File.Delete(Path.Combine(sShpDir, "latlong.shp"))
             Dim boxes As List(Of String) = Convert(Kml.Write("base2.kml", Kml.ThreeOfEach), True)
             Assert.StartsWith("Country Shapefile: The color scheme file was not processed", boxes(0))
             Ui.Run(Sub()
@@ -143,7 +143,7 @@ Public Class MapViewerTests
                        Assert.False(Ui.Viewer.chkLatLon.Enabled)
                    End Sub)
         Finally
-            Directory.Delete(sStub, True)
+            Directory.Delete(sShpDir, True)
         End Try
     End Sub
 
