@@ -1,7 +1,7 @@
 Public Class ConversionTests
 
     <Fact>
-    Public Sub J1_MainWindowStartsInTheFreeEditionWithBothTypesOn2D()
+    Public Sub MainWindowStartsInTheFreeEditionWithBothTypesOn2D()
         Ui.Run(Sub()
                    KMLFeatureExtractor.My.MyProject.Forms.frmMain = Nothing
                    Main.Show()
@@ -14,7 +14,7 @@ Public Class ConversionTests
     End Sub
 
     <Fact>
-    Public Sub J3_KmlConvertsTheFirstTwoFeaturesOfEachTypeInTheFreeEdition()
+    Public Sub KmlConvertsTheFirstTwoFeaturesOfEachTypeInTheFreeEdition()
         Dim sKml As String = Kml.Write("roads.kml", Kml.ThreeOfEach)
         Dim sBase As String = Path.Combine(Path.GetDirectoryName(sKml), "roads")
         Ui.Prepare(sKml)
@@ -59,7 +59,7 @@ Public Class ConversionTests
     End Sub
 
     <Fact>
-    Public Sub J12_ExitButtonClosesTheMainWindow()
+    Public Sub ExitButtonClosesTheMainWindow()
         Ui.Run(Sub()
                    Dim frm As frmMain = Main
                    frm.Show()

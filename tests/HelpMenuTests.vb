@@ -3,11 +3,11 @@ Imports System.Net
 Imports System.Net.Sockets
 Imports Microsoft.Win32
 
-''' <summary>The Help menu's dialogs: About, Check for Update, Register and Help contents (J7 to J10).</summary>
+''' <summary>The Help menu's dialogs: About, Check for Update, Register and Help contents.</summary>
 Public Class HelpMenuTests
 
     <Fact>
-    Public Sub J9_AboutShowsThisMachinesDetails()
+    Public Sub AboutShowsThisMachinesDetails()
         Dim shown As New Dictionary(Of String, String)
         Ui.Drive(Sub() Main.mnuAbout.PerformClick(), {},
                  Sub(dlg)
@@ -40,7 +40,7 @@ Public Class HelpMenuTests
     End Function
 
     <Fact>
-    Public Sub J8_UpdateCheckAgainstTheUpdateServerStandIn()
+    Public Sub UpdateCheckAgainstTheUpdateServerStandIn()
         Dim sXml As String = Path.Combine(Kml.NewFolder(), "AppUpdate.xml")
         Dim iPort As Integer = FreePort()
         Dim sPfx As String = Path.ChangeExtension(sXml, ".pfx")
@@ -97,7 +97,7 @@ Public Class HelpMenuTests
     End Sub
 
     <Fact>
-    Public Sub J7_AWrongCodeIsRefusedAndTheThirdTryCloses()
+    Public Sub AWrongCodeIsRefusedAndTheThirdTryCloses()
         Dim seen As New List(Of String)
         Dim boxes As List(Of String) = Ui.Drive(Sub() Main.mnuRegister.PerformClick(), {},
             Sub(dlg)
@@ -123,7 +123,7 @@ Public Class HelpMenuTests
     End Sub
 
     <Fact>
-    Public Sub J10_HelpContentsLieBesideTheProgramWhereTheMenuLooks()
+    Public Sub HelpContentsLieBesideTheProgramWhereTheMenuLooks()
         Ui.Run(Sub() Main.Show())
         Dim sChm As String = (sAppPath & "Help\KMLFeatureExtractor.chm").Replace("\", "/")
         Assert.Equal("ITSF", Text.Encoding.ASCII.GetString(File.ReadAllBytes(sChm), 0, 4))

@@ -1,6 +1,6 @@
 Imports ICSharpCode.SharpZipLib.Zip
 
-''' <summary>The conversion's other paths: KMZ, browsing and the input checks (jobs J2, J4, J5).</summary>
+''' <summary>The conversion's other paths: KMZ, browsing and the input checks.</summary>
 Public Class InputTests
 
     Private Shared Function Outputs(ByVal sFolder As String) As String()
@@ -20,7 +20,7 @@ Public Class InputTests
     End Function
 
     <Fact>
-    Public Sub J4_KmzConvertsItsKmlAndRemovesTheExtractedFile()
+    Public Sub KmzConvertsItsKmlAndRemovesTheExtractedFile()
         Dim sKmz As String = WriteKmz(Kml.ThreeOfEach)
         Ui.Prepare(sKmz)
 
@@ -34,7 +34,7 @@ Public Class InputTests
     End Sub
 
     <Fact>
-    Public Sub J4_AnExistingExtractedFileIsAskedAboutFirst()
+    Public Sub AnExistingExtractedFileIsAskedAboutFirst()
         Dim sKmz As String = WriteKmz(Kml.ThreeOfEach)
         Dim sFolder As String = Path.GetDirectoryName(sKmz)
         Dim sKfex As String = Path.Combine(sFolder, "trip.kfex")
@@ -54,7 +54,7 @@ Public Class InputTests
     End Sub
 
     <Fact>
-    Public Sub J2_BrowseFillsThePathAndClearsTheLastResults_CancelChangesNothing()
+    Public Sub BrowseFillsThePathAndClearsTheLastResults_CancelChangesNothing()
         Dim sKml As String = Kml.Write("first.kml", Kml.ThreeOfEach)
         Dim sOther As String = Kml.Write("other.kml", Kml.ThreeOfEach)
         Ui.Prepare(sKml)
@@ -82,7 +82,7 @@ Public Class InputTests
     End Sub
 
     <Fact>
-    Public Sub J5_WrongInputIsRefusedWithItsMessage()
+    Public Sub WrongInputIsRefusedWithItsMessage()
         Dim sKml As String = Kml.Write("in.kml", Kml.ThreeOfEach)
         Dim sFolder As String = Path.GetDirectoryName(sKml)
 
@@ -114,7 +114,7 @@ Public Class InputTests
     End Sub
 
     <Fact>
-    Public Sub J5_ThreeDIsRefusedInTheFreeEdition()
+    Public Sub ThreeDIsRefusedInTheFreeEdition()
         Ui.Prepare(Kml.Write("in.kml", Kml.ThreeOfEach))
         Dim boxes As List(Of String) = Ui.Drive(Sub() Main.cboPntType.SelectedIndex = 2, {})
         Assert.StartsWith("3D Shapefiles: The 3D shapefile option is available in the KML Feature Extractor Plus version.", boxes.Single())
@@ -133,7 +133,7 @@ Public Class InputTests
     End Sub
 
     <Fact>
-    Public Sub J5_ExistingOutputsAreAskedAboutOncePerType_NoSkipsThatType()
+    Public Sub ExistingOutputsAreAskedAboutOncePerType_NoSkipsThatType()
         Dim sKml As String = Kml.Write("in.kml", Kml.ThreeOfEach)
         Dim sBase As String = Path.Combine(Path.GetDirectoryName(sKml), "in")
         File.WriteAllText(sBase & "_ply.shp", "old")
@@ -154,7 +154,7 @@ Public Class InputTests
     End Sub
 
     <Fact>
-    Public Sub J5_ATypeSetToNoneIsNotWritten()
+    Public Sub ATypeSetToNoneIsNotWritten()
         Dim sKml As String = Kml.Write("in.kml", Kml.ThreeOfEach)
         Ui.Prepare(sKml)
         Ui.Run(Sub() Main.cboPlyType.SelectedIndex = 0)

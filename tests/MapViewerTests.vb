@@ -3,7 +3,7 @@ Imports MapWinGIS
 Imports NetTopologySuite.Features
 Imports NetTopologySuite.Geometries
 
-''' <summary>The map viewer that a conversion fills (job J6).</summary>
+''' <summary>The map viewer that a conversion fills.</summary>
 Public Class MapViewerTests
 
     Private Shared Function Convert(ByVal sKml As String, ByVal bPoints As Boolean) As List(Of String)
@@ -20,7 +20,7 @@ Public Class MapViewerTests
     End Function
 
     <Fact>
-    Public Sub J6_ConversionShowsBothLayersAndTheButtonsZoomAndSetTheCursor()
+    Public Sub ConversionShowsBothLayersAndTheButtonsZoomAndSetTheCursor()
         Dim sKml As String = Kml.Write("map.kml", Kml.ThreeOfEach)
         Convert(sKml, True)
 
@@ -64,7 +64,7 @@ Public Class MapViewerTests
     End Sub
 
     <Fact>
-    Public Sub J6_ATypeWhoseOldOutputsAreKeptAddsNoLayer()
+    Public Sub ATypeWhoseOldOutputsAreKeptAddsNoLayer()
         Dim sKml As String = Kml.Write("kept.kml", Kml.ThreeOfEach)
         File.WriteAllText(GetFullFileNameWoExt(sKml) & "_ply.shp", "old")
         Ui.Prepare(sKml)
@@ -103,7 +103,7 @@ Public Class MapViewerTests
         "</ShapefileColoringScheme></SFRendering>"
 
     <Fact>
-    Public Sub J6_BaseLayersBesideTheProgramShowInTheirSchemeAndFollowTheirBoxes()
+    Public Sub BaseLayersBesideTheProgramShowInTheirSchemeAndFollowTheirBoxes()
         Dim sShpDir As String = Path.Combine(Path.GetDirectoryName(GetType(frmMain).Assembly.Location), "Shapefiles")
         Directory.CreateDirectory(sShpDir)
         Try

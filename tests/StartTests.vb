@@ -3,7 +3,7 @@ Imports KMLFeatureExtractor.My
 Public Class StartTests
 
     <Fact>
-    Public Sub J11_J12_OptionsSetBeforeMenuExitAreThereAtTheNextStart()
+    Public Sub OptionsSetBeforeMenuExitAreThereAtTheNextStart()
         Ui.Run(Sub()
                    Dim bWGS84 As Boolean = MySettings.Default.GenWGS84prjForPolyline
                    Dim bMapPoint As Boolean = MySettings.Default.DispInMapPolyline
